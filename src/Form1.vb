@@ -268,7 +268,7 @@ Public Class Form1
                     If isNewVersionAvailable Then
                         ' Affichez le message de mise à jour et lancez le lien.
                         MsgBox("A new version is available!" & vbNewLine & "You need to download it in order to access the GIC Desktop app!", MsgBoxStyle.ApplicationModal, "Gmod Inter Chat Desktop")
-                        Process.Start(New ProcessStartInfo("http://chat-server.example") With {.UseShellExecute = True})
+                        Process.Start(New ProcessStartInfo(ChatServer("http://chat-server.example")) With {.UseShellExecute = True})
                         Application.Exit()
                         Return True
                     End If
@@ -442,7 +442,7 @@ Public Class Form1
 
         Try
             ' Effectuez une requête POST et récupérez la réponse
-            Dim response As HttpResponseMessage = Await httpClient.PostAsync("http://chat-server.example/api.php", content)
+            Dim response As HttpResponseMessage = Await httpClient.PostAsync(ChatServer("http://chat-server.example") & "/api.php", content)
 
             ' Lire le contenu de la réponse
             Dim responseContent As String = Await response.Content.ReadAsStringAsync()
@@ -696,7 +696,7 @@ Public Class Form1
                 End If
             Next
 
-            CheckForNewVersion("4.1", "http://chat-server.example/gic_desktop_version.php")
+            CheckForNewVersion("4.1", ChatServer("http://chat-server.example") & "/gic_desktop_version.php")
             If CheckBox1.Checked AndAlso Not String.IsNullOrEmpty(TextBox1.Text) Then
                 Await APICheck()
             End If
@@ -730,7 +730,7 @@ Public Class Form1
 
         Try
             ' Effectuez une requête POST et récupérez la réponse
-            Dim response As HttpResponseMessage = Await httpClient.PostAsync("http://chat-server.example/send.php", content)
+            Dim response As HttpResponseMessage = Await httpClient.PostAsync(ChatServer("http://chat-server.example") & "/send.php", content)
 
             ' Lire le contenu de la réponse
             Dim responseContent As String = Await response.Content.ReadAsStringAsync()
@@ -750,7 +750,7 @@ Public Class Form1
     End Function
 
     Public Async Sub PlayTextAsSpeech(text As String)
-        Dim url As String = "https://tts.cyzon.us/tts/?text=" & Uri.EscapeDataString(text)
+        Dim url As String = SpeechService("https://tts.cyzon.us") & "/tts/?text=" & Uri.EscapeDataString(text)
         Using client As New HttpClient()
             Try
                 Dim response As HttpResponseMessage = Await client.GetAsync(url)
@@ -781,7 +781,7 @@ Public Class Form1
         End If
         Try
             ' Create a GET request
-            Dim response As HttpResponseMessage = Await httpClient.GetAsync("http://chat-server.example/get.php")
+            Dim response As HttpResponseMessage = Await httpClient.GetAsync(ChatServer("http://chat-server.example") & "/get.php")
 
             ' Read the response content
             Dim responseContent As String = Await response.Content.ReadAsStringAsync()
@@ -961,7 +961,7 @@ Public Class Form1
         })
         Dim total = 0
         Try
-            Dim response As HttpResponseMessage = Await httpClient.PostAsync("http://chat-server.example/ping.php", content)
+            Dim response As HttpResponseMessage = Await httpClient.PostAsync(ChatServer("http://chat-server.example") & "/ping.php", content)
             Dim responseContent As String = Await response.Content.ReadAsStringAsync()
             Dim data As JArray = JArray.Parse(responseContent)
             RichTextBox2.Clear()
@@ -1153,7 +1153,7 @@ Public Class Form1
         })
 
         Try
-            Dim response As HttpResponseMessage = Await httpClient.PostAsync("http://chat-server.example/send.php", content)
+            Dim response As HttpResponseMessage = Await httpClient.PostAsync(ChatServer("http://chat-server.example") & "/send.php", content)
 
             If response.IsSuccessStatusCode Then
                 ' Effacer le champ texte et réactiver le bouton

@@ -170,7 +170,7 @@ Public Class Form2
 
                 Dim encodedContent As New FormUrlEncodedContent(content)
 
-                Dim response As HttpResponseMessage = Await client.PostAsync("https://chat-server.example/friends/send.php", encodedContent)
+                Dim response As HttpResponseMessage = Await client.PostAsync(ChatServer("https://chat-server.example") & "/friends/send.php", encodedContent)
                 Dim responseString As String = Await response.Content.ReadAsStringAsync()
                 ' The server can report a bad key or a malformed list in the body of a successful
                 ' response, so the body text is checked before success is shown.
@@ -198,7 +198,7 @@ Public Class Form2
                 Dim encodedContent As New FormUrlEncodedContent(content)
 
                 ' Only the API key is sent; the response body is the stored list itself.
-                Dim response As HttpResponseMessage = Await client.PostAsync("https://chat-server.example/friends/pull.php", encodedContent)
+                Dim response As HttpResponseMessage = Await client.PostAsync(ChatServer("https://chat-server.example") & "/friends/pull.php", encodedContent)
                 Dim responseString As String = Await response.Content.ReadAsStringAsync()
                 If response.IsSuccessStatusCode Then
                     ' These two messages arrive with a success status and must not be written to

@@ -1,0 +1,16 @@
+#!/usr/bin/env bash
+# Builds the program and the chat server replacement (stubs/ChatServer), starts the replacement on
+# loopback and the program pointed at it. Usage: ./start.sh [SERVER_VERSION]
+set -euo pipefail
+cd "$(dirname "$0")"
+dotnet build src -v q -nologo
+dotnet build stubs/ChatServer -v q -nologo
+port=${GIC_PORT:-8787}
+mono stubs/ChatServer/bin/Debug/net48/ChatServer.exe "$port" "${1:-4.1}" &
+server=$!
+trap 'kill $server' EXIT
+sleep 1
+export GIC_SERVER=http://127.0.0.1:$port GIC_TTS=http://127.0.0.1:$port MONO_IOMAP=all
+run=(mono src/bin/Debug/net48/GmodInterChatWeb.exe)
+if [ -z "${DISPLAY:-}" ]; then run=(xvfb-run -a -s "-screen 0 1280x800x24" "${run[@]}"); fi
+"${run[@]}"
