@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # Builds the program and the chat server replacement (stubs/ChatServer), starts the replacement on
-# loopback and the program pointed at it. Usage: ./start.sh [SERVER_VERSION]
+# loopback and the program pointed at it, until the program, and any restart of it (Log out, Apply
+# and Save), has ended. Usage: ./start.sh [SERVER_VERSION]
 set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build src -v q -nologo
@@ -11,6 +12,10 @@ server=$!
 trap 'kill $server' EXIT
 sleep 1
 export GIC_SERVER=http://127.0.0.1:$port GIC_TTS=http://127.0.0.1:$port MONO_IOMAP=all
-run=(mono src/bin/Debug/net48/GmodInterChatWeb.exe)
-if [ -z "${DISPLAY:-}" ]; then run=(xvfb-run -a -s "-screen 0 1280x800x24" "${run[@]}"); fi
-"${run[@]}"
+export ALSA_CONFIG_PATH=/usr/share/alsa/alsa.conf:$PWD/stubs/asound.conf
+program='mono src/bin/Debug/net48/GmodInterChatWeb.exe; while pgrep -f GmodInterChatWeb.exe >/dev/null; do sleep 1; done'
+if [ -z "${DISPLAY:-}" ]; then
+  xvfb-run -a -s "-screen 0 1280x800x24" bash -c "$program"
+else
+  bash -c "$program"
+fi

@@ -459,6 +459,7 @@ Public Class Form1
                 Label2.Text = json("username").ToString()
                 steamid = json("steamid").ToString()
                 _username = json("username").ToString()
+                _signature = json("signature").ToString()
 
 
                 Dim avatarUrl As String = json("avatar").ToString()
@@ -990,7 +991,7 @@ Public Class Form1
                     ' Vérifier si l'utilisateur (signature) est dans le fichier friends.txt
                     If (FriendsToast And Not JoinLeaveMessage) <> 0 Then
                         Dim friendsFilePath As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "gic_desktop\friends.txt")
-                        Dim lines As String() = File.ReadAllLines(friendsFilePath)
+                        Dim lines As String() = If(File.Exists(friendsFilePath), File.ReadAllLines(friendsFilePath), New String() {})
 
                         For Each line As String In lines
                             If line.Length >= 4 AndAlso line.Substring(0, 4) = si Then
@@ -1072,7 +1073,7 @@ Public Class Form1
                     ' Vérifier si l'utilisateur (signature) est dans le fichier friends.txt
                     If (FriendsToast And Not JoinLeaveMessage) <> 0 Then
                         Dim friendsFilePath As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "gic_desktop\friends.txt")
-                        Dim lines As String() = File.ReadAllLines(friendsFilePath)
+                        Dim lines As String() = If(File.Exists(friendsFilePath), File.ReadAllLines(friendsFilePath), New String() {})
 
                         For Each line As String In lines
                             If line.Length >= 4 AndAlso line.Substring(0, 4) = item AndAlso AbleToLeavePopup = 1 Then

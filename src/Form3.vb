@@ -68,7 +68,7 @@ Public Class Form3
     ''' shown together in one warning.
     ''' </summary>
     Private Sub LoadSkins()
-        Dim skinsFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "gic_desktop\skins")
+        Dim skinsFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "gic_desktop", "skins")
         Dim errors As New List(Of String)
 
         ' Check if the directory exists
@@ -125,10 +125,10 @@ Public Class Form3
         If selectedSkin = "Default" Then
             ' Default is stored as the word default, and any other choice as a full path: choosing
             ' forest.png writes the roaming application data folder followed by
-            ' gic_desktop\skins\forest.png.
+            ' gic_desktop, skins and forest.png, joined by the system's separator.
             File.WriteAllText(skinFilePath, "default")
         Else
-            File.WriteAllText(skinFilePath, Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), $"gic_desktop\skins\{selectedSkin}"))
+            File.WriteAllText(skinFilePath, Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "gic_desktop", "skins", selectedSkin))
         End If
 
         ' MessageBox.Show blocks, so the restart happens only after the user closes this dialog.

@@ -19,7 +19,6 @@ Namespace IWshRuntimeLibrary
         End Sub
 
         Public Sub Save()
-            Directory.CreateDirectory(Path.GetDirectoryName(fullName))
             File.WriteAllText(fullName, TargetPath)
         End Sub
     End Class
