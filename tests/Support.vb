@@ -35,6 +35,12 @@ Public MustInherit Class FormTest
         End Get
     End Property
 
+    Protected ReadOnly Property SettingsFile As String
+        Get
+            Return Path.Combine(GicFolder, "settings.txt")
+        End Get
+    End Property
+
     ''' <summary>Starts the chat server replacement announcing the version, and points the program at it.</summary>
     Protected Function StartServer(version As String) As String
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
@@ -87,7 +93,7 @@ Public MustInherit Class FormTest
         options?.Invoke(form)
         form.TextBox1.Text = key
         form.Button1.PerformClick()
-        Assert.True(WaitUntil(Function() form.Label1.Text = "Success!" OrElse form.Label1.Text.StartsWith("Error")))
+        Assert.True(WaitUntil(Function() form.Panel1.Visible OrElse form.Label1.Text.StartsWith("Error")))
         Return form
     End Function
 
@@ -102,6 +108,33 @@ Public MustInherit Class FormTest
 
     Protected Shared Function OpenPopups() As List(Of MentionForm)
         Return Application.OpenForms.OfType(Of MentionForm)().ToList()
+    End Function
+
+    Protected ReadOnly SeenPopups As New Dictionary(Of String, Drawing.Color)
+
+    ''' <summary>Waits until a popup with this text has been seen; popups close by themselves, so the
+    ''' text and colour of each that shows meanwhile is kept in SeenPopups.</summary>
+    Protected Function WaitForPopup(text As String, Optional seconds As Double = 10) As Boolean
+        Return WaitUntil(Function()
+                             For Each popup In OpenPopups()
+                                 Dim label = popup.Controls.OfType(Of Label)().Single()
+                                 SeenPopups(label.Text) = label.BackColor
+                             Next
+                             Return SeenPopups.ContainsKey(text)
+                         End Function, seconds)
+    End Function
+
+    Protected Function SoundPlayed() As Boolean
+        Return WaitUntil(Function() File.Exists(SoundFile) AndAlso New FileInfo(SoundFile).Length > 44)
+    End Function
+
+    ''' <summary>Raises a control's protected On… event method, as the user's key or mouse would.</summary>
+    Protected Shared Sub Raise(target As Control, method As String, args As EventArgs)
+        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(target, {args})
+    End Sub
+
+    Protected Shared Function PrivateField(Of T)(target As Object, name As String) As T
+        Return CType(target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target), T)
     End Function
 
     ''' <summary>Answers each message box (its first button) and input box (the next of the answers,
@@ -144,6 +177,9 @@ Public MustInherit Class FormTest
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
         dialogTimer?.Stop()
         For Each form In Application.OpenForms.Cast(Of Form)().ToList()
+            For Each timer In {"_pingTimer", "_fetchTimer", "_typingTimer"}.Where(Function(name) TypeOf form Is Form1)
+                PrivateField(Of Windows.Forms.Timer)(form, timer).Stop()
+            Next
             form.Close()
             form.Dispose()
         Next
