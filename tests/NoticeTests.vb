@@ -1,13 +1,16 @@
 Public Class NoticeTests
     Inherits FormTest
 
+    ''' <summary>Logs in with the options, fills the history, then has Bob mention Alice.</summary>
+    Private Sub MentionAfterHistory(options As Action(Of Form1))
+        FillHistory(LogIn(options:=options))
+        Assert.Empty(OpenPopups())
+        Say(BobSteamID, "[WEB] Bob", "look @Alice")
+    End Sub
+
     <Fact>
     Public Sub MentionShowsYellowPopupOnTopAndPlaysSound()
-        Dim form = LogIn(options:=Sub(f) f.CheckBox6.Checked = True)
-        FillHistory(form)
-        Assert.Empty(OpenPopups())
-
-        Say(BobSteamID, "[WEB] Bob", "look @Alice")
+        MentionAfterHistory(Sub(f) f.CheckBox6.Checked = True)
 
         Assert.True(WaitUntil(Function() OpenPopups().Any()))
         Dim label = OpenPopups().Single().Controls.OfType(Of Label)().Single()
@@ -19,10 +22,7 @@ Public Class NoticeTests
 
     <Fact>
     Public Sub PopupsAreNotOnTopAndSilentWithoutTheirOptions()
-        Dim form = LogIn(options:=Sub(f) f.CheckBox7.Checked = False)
-        FillHistory(form)
-
-        Say(BobSteamID, "[WEB] Bob", "look @Alice")
+        MentionAfterHistory(Sub(f) f.CheckBox7.Checked = False)
 
         Assert.True(WaitUntil(Function() OpenPopups().Any()))
         Assert.False(OpenPopups().Single().TopMost)
@@ -85,10 +85,7 @@ Public Class NoticeTests
         Dim console = System.Console.Out
         System.Console.SetOut(output)
         Try
-            Dim form = LogIn(options:=Sub(f) f.CheckBox8.Checked = True)
-            FillHistory(form)
-
-            Say(BobSteamID, "[WEB] Bob", "look @Alice")
+            MentionAfterHistory(Sub(f) f.CheckBox8.Checked = True)
 
             Assert.True(WaitUntil(Function() output.ToString().Contains("[toast] [WEB] Bob mentioned you :" & Environment.NewLine & "[toast] look @Alice")))
             Assert.Empty(OpenPopups())
