@@ -71,6 +71,8 @@ Public Class ChatTests
         Assert.False(File.Exists(SoundFile))
         Say(BobSteamID, "[WEB] Bob", "please read this message aloud")
         Assert.True(SoundPlayed())
+        Dim speech = New Net.WebClient().DownloadData(Server & "/tts/?text=please%20read%20this%20message%20aloud")
+        Assert.InRange(New FileInfo(SoundFile).Length, 45, 3 * speech.Length)
         form.CheckBox11.Checked = False
         Assert.Contains("TTS = false", File.ReadAllLines(SettingsFile))
     End Sub

@@ -140,17 +140,18 @@ Module Program
         Return text.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;").Replace("""", "&quot;").Replace("'", "&#039;")
     End Function
 
-    ''' <summary>WAV speech of the text, made by espeak-ng.</summary>
+    ''' <summary>WAV speech of the text, made by espeak-ng into a file so that its header holds the real sizes.</summary>
     Private Function Speak(text As String) As Byte()
-        Dim info As New ProcessStartInfo("espeak-ng", "--stdout") With {
-            .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True}
-        Using espeak = Process.Start(info), wav As New MemoryStream()
+        Dim wavFile = Path.GetTempFileName()
+        Using espeak = Process.Start(New ProcessStartInfo("espeak-ng", $"-w ""{wavFile}""") With {
+            .UseShellExecute = False, .RedirectStandardInput = True})
             espeak.StandardInput.Write(text)
             espeak.StandardInput.Close()
-            espeak.StandardOutput.BaseStream.CopyTo(wav)
             espeak.WaitForExit()
-            Return wav.ToArray()
         End Using
+        Dim wav = File.ReadAllBytes(wavFile)
+        File.Delete(wavFile)
+        Return wav
     End Function
 
     Private Sub Reply(context As HttpListenerContext, status As Integer, body As Object, Optional contentType As String = Nothing)
