@@ -13,7 +13,7 @@ trap 'kill $server' EXIT
 sleep 1
 export GIC_SERVER=http://127.0.0.1:$port GIC_TTS=http://127.0.0.1:$port MONO_IOMAP=all
 export ALSA_CONFIG_PATH=/usr/share/alsa/alsa.conf:$PWD/stubs/asound.conf
-program='mono src/bin/Debug/net48/GmodInterChatWeb.exe; while pgrep -f GmodInterChatWeb.exe >/dev/null; do sleep 1; done'
+program='mono src/bin/Debug/net48/GmodInterChatWeb.exe; while pgrep -f "^[^ ]*mono .*GmodInterChatWeb.exe" >/dev/null; do sleep 1; done'
 if [ -z "${DISPLAY:-}" ]; then
   xvfb-run -a -s "-screen 0 1280x800x24" bash -c "openbox & $program"
 else
