@@ -252,9 +252,9 @@ Public Class Form1
 
                     Dim isNewVersionAvailable As Boolean = False
 
-                    For i As Integer = 0 To Math.Min(currentVersionBytes.Length - 1, githubVersionBytes.Length - 1)
-                        Dim currentVersionByte As Integer = Integer.Parse(currentVersionBytes(i))
-                        Dim githubVersionByte As Integer = Integer.Parse(githubVersionBytes(i))
+                    For i As Integer = 0 To Math.Max(currentVersionBytes.Length - 1, githubVersionBytes.Length - 1)
+                        Dim currentVersionByte As Integer = If(i < currentVersionBytes.Length, Integer.Parse(currentVersionBytes(i)), 0)
+                        Dim githubVersionByte As Integer = If(i < githubVersionBytes.Length, Integer.Parse(githubVersionBytes(i)), 0)
 
                         If githubVersionByte > currentVersionByte Then
                             ' Une nouvelle version est disponible
@@ -432,7 +432,8 @@ Public Class Form1
         ' Définissez le protocole SSL/TLS
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 
-        ' Créez un objet HttpClient avec le handler
+        ' Créez un objet HttpClient avec le handler, en libérant le précédent
+        httpClient.Dispose()
         httpClient = New HttpClient(handler)
 
         ' Créez un FormUrlEncodedContent avec le paramètre "apiKey"
@@ -499,6 +500,7 @@ Public Class Form1
                 writer.WriteLine("UWPToast = " & If(CheckBox8.Checked, "true", "false"))
                 writer.WriteLine("FriendsToast = " & If(CheckBox9.Checked, "true", "false"))
                 writer.WriteLine("DisableWhenGmod = " & If(CheckBox10.Checked, "true", "false"))
+                writer.WriteLine("TTS = " & If(CheckBox11.Checked, "true", "false"))
 
             End Using
             MentionEnabled = If(CheckBox3.Checked, 1, 0)
@@ -750,6 +752,7 @@ Public Class Form1
         End Try
     End Function
 
+    Private speech As Task = Task.CompletedTask
     Public Async Sub PlayTextAsSpeech(text As String)
         Dim url As String = SpeechService("https://tts.cyzon.us") & "/tts/?text=" & Uri.EscapeDataString(text)
         Using client As New HttpClient()
@@ -757,12 +760,17 @@ Public Class Form1
                 Dim response As HttpResponseMessage = Await client.GetAsync(url)
                 response.EnsureSuccessStatusCode()
                 Dim audioBytes As Byte() = Await response.Content.ReadAsByteArrayAsync()
-                Dim tempFilePath As String = Path.GetTempFileName() & ".mp3"
+                Dim tempFilePath As String = Path.GetTempFileName()
                 File.WriteAllBytes(tempFilePath, audioBytes)
-                Using player As New SoundPlayer(tempFilePath)
-                    player.PlaySync()
-                End Using
-                File.Delete(tempFilePath)
+                Try
+                    Using player As New SoundPlayer(tempFilePath)
+                        ' Lire hors du fil de l'interface, un message après l'autre
+                        speech = speech.ContinueWith(Sub(previous) player.PlaySync())
+                        Await speech
+                    End Using
+                Finally
+                    File.Delete(tempFilePath)
+                End Try
             Catch ex As Exception
                 Console.WriteLine("Erreur: " & ex.Message)
             End Try

@@ -22,7 +22,7 @@ Public Class LoginWindowTests
         Assert.True(form.Panel1.Visible)
         Assert.Equal({"AutoLogin = false", "ApiKey = key-alice", "Autorun = false", "Mentions = true", "NewMessageToast = false",
                       "JoinLeaveMessage = false", "Sounds = false", "PopupFocus = true", "UWPToast = false", "FriendsToast = true",
-                      "DisableWhenGmod = true"}, File.ReadAllLines(SettingsFile))
+                      "DisableWhenGmod = true", "TTS = false"}, File.ReadAllLines(SettingsFile))
         Say(BobSteamID, "[WEB] Bob", "after login")
         Assert.True(WaitUntil(Function() form.RichTextBox1.Text.Contains("after login") AndAlso form.Label3.Text = "Total online: 1"))
     End Sub
@@ -45,7 +45,8 @@ Public Class LoginWindowTests
 
         Dim form = OpenForm1()
 
-        Assert.True(WaitUntil(Function() form.Label1.Text = "Success!"))
+        Assert.True(WaitUntil(Function() form.Label1.Text = "Success!" AndAlso form.Panel1.Visible))
+        Assert.Contains("TTS = true", File.ReadAllLines(SettingsFile))
         Assert.Equal("key-alice", form.TextBox1.Text)
         Assert.Equal({True, False, False, True, True, True, False, True, False, False, True},
                      {form.CheckBox1.Checked, form.CheckBox2.Checked, form.CheckBox3.Checked, form.CheckBox4.Checked,
