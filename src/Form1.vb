@@ -864,6 +864,7 @@ Public Class Form1
                         closeTimer.Interval = 1750 ' Set the interval for 1.75 second
                         AddHandler closeTimer.Tick, Sub(sender2, e2)
                                                         messagePopup.Close() ' Close the form when the timer ticks
+                                                        mentionForms.Remove(messagePopup)
                                                         closeTimer.Stop() ' Stop the timer
                                                     End Sub
                         closeTimer.Start()
@@ -914,6 +915,7 @@ Public Class Form1
                         closeTimer.Interval = 5000 ' Set the interval for 5 seconds
                         AddHandler closeTimer.Tick, Sub(sender2, e2)
                                                         mentionPopup.Close() ' Close the form when the timer ticks
+                                                        mentionForms.Remove(mentionPopup)
                                                         closeTimer.Stop() ' Stop the timer
                                                     End Sub
                         closeTimer.Start()
@@ -1021,6 +1023,7 @@ Public Class Form1
                                 friendsTimer.Interval = 1750 ' Set the interval for 1.75 seconds
                                 AddHandler friendsTimer.Tick, Sub(sender2, e2)
                                                                   friendsForm.Close() ' Close the form when the timer ticks
+                                                                  mentionForms.Remove(friendsForm)
                                                                   friendsTimer.Stop() ' Stop the timer
                                                               End Sub
                                 friendsTimer.Start()
@@ -1047,6 +1050,7 @@ Public Class Form1
                         friendsTimer.Interval = 1750 ' Set the interval for 1.75 seconds
                         AddHandler friendsTimer.Tick, Sub(sender2, e2)
                                                           friendsForm.Close() ' Close the form when the timer ticks
+                                                          mentionForms.Remove(friendsForm)
                                                           friendsTimer.Stop() ' Stop the timer
                                                       End Sub
                         friendsTimer.Start()
@@ -1054,6 +1058,7 @@ Public Class Form1
 
                     ' Ajouter l'utilisateur à la liste des joueurs
                     players.Add(si)
+                    playerNames(si) = un
                 End If
             Next
             ' Vérifier les joueurs qui ont quitté la salle
@@ -1076,7 +1081,7 @@ Public Class Form1
 
             ' Supprimer les joueurs qui ont quitté de la liste des joueurs
             For Each item As String In departedPlayers
-                Dim departedUsername As String = players.FirstOrDefault(Function(sig) ReplaceSpecialChars(sig) = item)
+                Dim departedUsername As String = playerNames.FirstOrDefault(Function(sig) ReplaceSpecialChars(sig.Key) = item).Value
                 If departedUsername IsNot Nothing Then
                     ' Vérifier si l'utilisateur (signature) est dans le fichier friends.txt
                     If (FriendsToast And Not JoinLeaveMessage) <> 0 Then
@@ -1104,6 +1109,7 @@ Public Class Form1
                                 friendsTimer.Interval = 1750 ' Set the interval for 1.75 seconds
                                 AddHandler friendsTimer.Tick, Sub(sender2, e2)
                                                                   friendsForm.Close() ' Close the form when the timer ticks
+                                                                  mentionForms.Remove(friendsForm)
                                                                   friendsTimer.Stop() ' Stop the timer
                                                                   AbleToLeavePopup = 1 ' Enable leaving popup again
                                                               End Sub
@@ -1130,6 +1136,7 @@ Public Class Form1
                         friendsTimer.Interval = 1750 ' Set the interval for 1.75 seconds
                         AddHandler friendsTimer.Tick, Sub(sender2, e2)
                                                           friendsForm.Close() ' Close the form when the timer ticks
+                                                          mentionForms.Remove(friendsForm)
                                                           friendsTimer.Stop() ' Stop the timer
                                                           AbleToLeavePopup = 1 ' Enable leaving popup again
                                                       End Sub
@@ -1138,6 +1145,7 @@ Public Class Form1
                 End If
                 ' Supprimer l'utilisateur de la liste des joueurs
                 players.Remove(item)
+                playerNames.Remove(item)
             Next
         Catch ex As Exception
 
@@ -1145,6 +1153,7 @@ Public Class Form1
     End Sub
 
     Dim players As New List(Of String)
+    Dim playerNames As New Dictionary(Of String, String) ' Nom d'utilisateur de chaque signature
     Dim joinedSignatures As New List(Of String)() ' Liste pour stocker les signatures qui ont rejoint
     Dim AbleToLeavePopup As Integer = 1
     Private Async Sub SendChatMessage()

@@ -59,8 +59,8 @@ Public Class NoticeTests
         Assert.Equal(Drawing.Color.LightGreen, SeenPopups("[WEB] Bob joined the GIC"))
         Assert.True(SoundPlayed())
 
-        Assert.True(WaitForPopup("BO02 left the GIC", 15))
-        Assert.Equal(Drawing.Color.LightCoral, SeenPopups("BO02 left the GIC"))
+        Assert.True(WaitForPopup("[WEB] Bob left the GIC", 15))
+        Assert.Equal(Drawing.Color.LightCoral, SeenPopups("[WEB] Bob left the GIC"))
     End Sub
 
     <Fact>
@@ -73,10 +73,10 @@ Public Class NoticeTests
                                   Ping(CarolSteamID, "[WEB] Carol")
                                   Return WaitForPopup("[WEB] Bob joined the GIC", 0.3) AndAlso form.Label3.Text = "Total online: 3"
                               End Function))
-        Assert.True(WaitForPopup("BO02 left the GIC", 15))
+        Assert.True(WaitForPopup("[WEB] Bob left the GIC", 15))
         WaitUntil(Function() form.Label3.Text = "Total online: 1")
 
-        Assert.Equal({"[WEB] Bob joined the GIC", "BO02 left the GIC"}, SeenPopups.Keys)
+        Assert.Equal({"[WEB] Bob joined the GIC", "[WEB] Bob left the GIC"}, SeenPopups.Keys)
     End Sub
 
     <Fact>
