@@ -1081,7 +1081,7 @@ Public Class Form1
 
             ' Supprimer les joueurs qui ont quitté de la liste des joueurs
             For Each item As String In departedPlayers
-                Dim departedUsername As String = playerNames.FirstOrDefault(Function(sig) ReplaceSpecialChars(sig.Key) = item).Value
+                Dim departedUsername As String = playerNames(item)
                 If departedUsername IsNot Nothing Then
                     ' Vérifier si l'utilisateur (signature) est dans le fichier friends.txt
                     If (FriendsToast And Not JoinLeaveMessage) <> 0 Then
