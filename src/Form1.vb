@@ -154,8 +154,8 @@ Public Class Form1
         btn.FlatAppearance.MouseOverBackColor = Color.Transparent ' Définir la couleur de fond du bouton lorsqu'il est survolé
         btn.BackColor = Color.Transparent ' Définir la couleur de fond du bouton
     End Sub
-    Private Function AcceptAllCertifications(sender As Object, certification As System.Security.Cryptography.X509Certificates.X509Certificate, chain As System.Security.Cryptography.X509Certificates.X509Chain, sslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
-        Return sslPolicyErrors = System.Net.Security.SslPolicyErrors.None
+    Private Function AcceptValidCertificates(sender As Object, certification As X509Certificate, chain As X509Chain, sslPolicyErrors As SslPolicyErrors) As Boolean
+        Return sslPolicyErrors = SslPolicyErrors.None
     End Function
     Private backgroundForm As Form ' Déclarez le formulaire en dehors des méthodes
     Private isDragging As Boolean = False
@@ -427,7 +427,7 @@ Public Class Form1
         Dim handler As New HttpClientHandler()
 
         ' Réglez ServerCertificateCustomValidationCallback pour valider les certificats
-        handler.ServerCertificateCustomValidationCallback = AddressOf AcceptAllCertifications
+        handler.ServerCertificateCustomValidationCallback = AddressOf AcceptValidCertificates
 
         ' Définissez le protocole SSL/TLS
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
