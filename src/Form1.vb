@@ -299,10 +299,10 @@ Public Class Form1
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        Dim settingsFolderPath As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "gic_desktop\settings.txt")
+        Dim settingsFilePath As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "gic_desktop\settings.txt")
 
-        If File.Exists(settingsFolderPath) Then
-            Dim settingsContent As String = File.ReadAllText(settingsFolderPath)
+        If File.Exists(settingsFilePath) Then
+            Dim settingsContent As String = File.ReadAllText(settingsFilePath)
             Dim updatedContent As New StringBuilder()
             Dim autoLoginFound As Boolean = False
 
@@ -321,7 +321,7 @@ Public Class Form1
 
             If autoLoginFound Then
                 ' Écraser le fichier avec le nouveau contenu
-                File.WriteAllText(settingsFolderPath, updatedContent.ToString())
+                File.WriteAllText(settingsFilePath, updatedContent.ToString())
             End If
         End If
         Application.Restart()
@@ -609,11 +609,11 @@ Public Class Form1
             End If
         End If
 
-        Dim settingsFolderPath As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "gic_desktop\settings.txt")
+        Dim settingsFilePath As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "gic_desktop\settings.txt")
 
         ' Vérifier si le fichier de paramètres existe avant d'essayer de le lire
-        If File.Exists(settingsFolderPath) Then
-            Dim settingsContent As String = File.ReadAllText(settingsFolderPath)
+        If File.Exists(settingsFilePath) Then
+            Dim settingsContent As String = File.ReadAllText(settingsFilePath)
             Using reader As New StringReader(settingsContent)
                 Do
                     Dim line As String = reader.ReadLine()
@@ -655,9 +655,9 @@ Public Class Form1
         AddHandler trayIcon.Click, AddressOf TrayIcon_Click
 
         ' Vérifiez si le fichier settings.txt existe
-        If File.Exists(settingsFolderPath) Then
+        If File.Exists(settingsFilePath) Then
             ' Lire le contenu du fichier
-            Dim settings As String() = File.ReadAllText(settingsFolderPath).Split(Environment.NewLine.ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
+            Dim settings As String() = File.ReadAllText(settingsFilePath).Split(Environment.NewLine.ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
 
             ' Vérifier si le contenu du fichier n'est pas vide
             For Each setting As String In settings
