@@ -244,23 +244,23 @@ Public Class Form1
                 Dim response As HttpResponseMessage = client.GetAsync(url).Result
 
                 If response.IsSuccessStatusCode Then
-                    Dim githubVersion As String = response.Content.ReadAsStringAsync().Result
+                    Dim latestVersion As String = response.Content.ReadAsStringAsync().Result
 
-                    ' Comparaison des versions en tenant compte des octets selon la hiérarchie typique
-                    Dim currentVersionBytes As String() = currentVersion.Split("."c)
-                    Dim githubVersionBytes As String() = githubVersion.Trim().Split("."c)
+                    ' Comparaison des versions composante par composante, de la plus importante à la moins importante
+                    Dim currentVersionParts As String() = currentVersion.Split("."c)
+                    Dim latestVersionParts As String() = latestVersion.Trim().Split("."c)
 
                     Dim isNewVersionAvailable As Boolean = False
 
-                    For i As Integer = 0 To Math.Max(currentVersionBytes.Length - 1, githubVersionBytes.Length - 1)
-                        Dim currentVersionByte As Integer = If(i < currentVersionBytes.Length, Integer.Parse(currentVersionBytes(i)), 0)
-                        Dim githubVersionByte As Integer = If(i < githubVersionBytes.Length, Integer.Parse(githubVersionBytes(i)), 0)
+                    For i As Integer = 0 To Math.Max(currentVersionParts.Length - 1, latestVersionParts.Length - 1)
+                        Dim currentVersionPart As Integer = If(i < currentVersionParts.Length, Integer.Parse(currentVersionParts(i)), 0)
+                        Dim latestVersionPart As Integer = If(i < latestVersionParts.Length, Integer.Parse(latestVersionParts(i)), 0)
 
-                        If githubVersionByte > currentVersionByte Then
+                        If latestVersionPart > currentVersionPart Then
                             ' Une nouvelle version est disponible
                             isNewVersionAvailable = True
                             Exit For
-                        ElseIf githubVersionByte < currentVersionByte Then
+                        ElseIf latestVersionPart < currentVersionPart Then
                             Exit For
                         End If
                     Next
