@@ -978,35 +978,35 @@ Public Class Form1
             RichTextBox2.Clear()
 
             For Each item As JObject In data
-                Dim si = ReplaceSpecialChars(item("Signature").ToString())
-                Dim sti = ReplaceSpecialChars(item("SteamID").ToString())
-                Dim un = ReplaceSpecialChars(item("Username").ToString())
-                Dim ic = ReplaceSpecialChars(item("InChat").ToString())
-                Dim tp = If(ic = "1", " • • •", "")
+                Dim signature = ReplaceSpecialChars(item("Signature").ToString())
+                Dim steamId = ReplaceSpecialChars(item("SteamID").ToString())
+                Dim username = ReplaceSpecialChars(item("Username").ToString())
+                Dim inChat = ReplaceSpecialChars(item("InChat").ToString())
+                Dim typingMark = If(inChat = "1", " • • •", "")
 
                 ' Récupérer la valeur du donateur
-                Dim dn = item("donator").ToString()
+                Dim donator = item("donator").ToString()
 
-                If dn = 1 Then
-                    RichTextBox2.AppendText($"[⭐] [{si}] {sti} | {un}{tp}{Environment.NewLine}")
-                ElseIf dn > 1 Then
-                    RichTextBox2.AppendText($"[{dn}⭐] [{si}] {sti} | {un}{tp}{Environment.NewLine}")
+                If donator = 1 Then
+                    RichTextBox2.AppendText($"[⭐] [{signature}] {steamId} | {username}{typingMark}{Environment.NewLine}")
+                ElseIf donator > 1 Then
+                    RichTextBox2.AppendText($"[{donator}⭐] [{signature}] {steamId} | {username}{typingMark}{Environment.NewLine}")
                 Else
-                    RichTextBox2.AppendText($"[{si}] {sti} | {un}{tp}{Environment.NewLine}")
+                    RichTextBox2.AppendText($"[{signature}] {steamId} | {username}{typingMark}{Environment.NewLine}")
                 End If
                 total = total + 1
                 Label3.Text = $"Total online: {total}"
                 ' Vérifier si l'utilisateur est déjà dans la liste des joueurs
-                If Not players.Contains(si) Then
+                If Not players.Contains(signature) Then
                     ' Vérifier si l'utilisateur (signature) est dans le fichier friends.txt
                     If (FriendsToast And Not JoinLeaveMessage) <> 0 Then
                         Dim friendsFilePath As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "gic_desktop\friends.txt")
                         Dim lines As String() = If(File.Exists(friendsFilePath), File.ReadAllLines(friendsFilePath), New String() {})
 
                         For Each line As String In lines
-                            If line.Length >= 4 AndAlso line.Substring(0, 4) = si Then
+                            If line.Length >= 4 AndAlso line.Substring(0, 4) = signature Then
                                 ' La signature est présente dans le fichier friends.txt
-                                Dim friendsForm As New MentionForm(un, "join", 2, PopupFocus, UWPToast)
+                                Dim friendsForm As New MentionForm(username, "join", 2, PopupFocus, UWPToast)
                                 mentionForms.Add(friendsForm)
 
                                 ' Position the form above the last created form
@@ -1033,7 +1033,7 @@ Public Class Form1
 
                     ' Le joueur est nouveau dans la salle
                     If JoinLeaveMessage <> 0 Then
-                        Dim friendsForm As New MentionForm(un, "join", 2, PopupFocus, UWPToast)
+                        Dim friendsForm As New MentionForm(username, "join", 2, PopupFocus, UWPToast)
                         mentionForms.Add(friendsForm)
 
                         ' Position the form above the last created form
@@ -1057,8 +1057,8 @@ Public Class Form1
                     End If
 
                     ' Ajouter l'utilisateur à la liste des joueurs
-                    players.Add(si)
-                    playerNames(si) = un
+                    players.Add(signature)
+                    playerNames(signature) = username
                 End If
             Next
             ' Vérifier les joueurs qui ont quitté la salle
@@ -1066,9 +1066,9 @@ Public Class Form1
             For Each player As String In players
                 Dim found As Boolean = False
                 For Each item As JObject In data
-                    Dim si = ReplaceSpecialChars(item("Signature").ToString())
+                    Dim signature = ReplaceSpecialChars(item("Signature").ToString())
 
-                    If si = player Then
+                    If signature = player Then
                         found = True
                         Exit For
                     End If
