@@ -46,8 +46,7 @@ Public Class Form1
         typingTimer.Stop()
         typingTimer.Start()
         ' Vérifiez chaque caractère ajouté
-        Dim checker = TextBox2.Text
-        Dim actualHash As String = ComputeSha256Hash(checker)
+        Dim actualHash As String = ComputeSha256Hash(TextBox2.Text)
 
 
         If actualHash = ExpectedHash Then
@@ -369,12 +368,8 @@ Public Class Form1
 
         ' Préparez la ligne de texte à écrire ou à modifier
         Dim ttsLine As String = "TTS = " & If(CheckBox11.Checked, "true", "false")
-        Dim settingsContent As String = String.Empty
 
         If File.Exists(settingsFilePath) Then
-            ' Charger le contenu actuel
-            settingsContent = File.ReadAllText(settingsFilePath)
-
             ' Préparez le contenu mis à jour
             Dim lines = File.ReadAllLines(settingsFilePath)
             Dim foundTTS = False
@@ -519,10 +514,9 @@ Public Class Form1
                 If Not File.Exists(shortcutPath) Then
                     ' Create a Windows Script Host shell object
                     Dim wsh As New IWshRuntimeLibrary.WshShell()
-                    Dim shortcut As IWshRuntimeLibrary.IWshShortcut = Nothing
 
                     ' Create the shortcut
-                    shortcut = CType(wsh.CreateShortcut(shortcutPath), IWshRuntimeLibrary.IWshShortcut)
+                    Dim shortcut As IWshRuntimeLibrary.IWshShortcut = CType(wsh.CreateShortcut(shortcutPath), IWshRuntimeLibrary.IWshShortcut)
                     shortcut.TargetPath = Application.ExecutablePath
                     shortcut.WindowStyle = 7 ' Start the application minimized
                     shortcut.Save()
@@ -801,8 +795,6 @@ Public Class Form1
             ' Tri des messages par ordre chronologique
             Dim sortedMessages = messages.OrderBy(Function(msg) CInt(msg("id")))
 
-            ' Ajouter les nouveaux messages récupérés à la liste des derniers messages
-            Dim lastMessages As New List(Of String)
             For Each message As JObject In sortedMessages
                 Dim messageId As Integer = CInt(message("id"))
                 If alreadyDisplayedIds.Contains(messageId) Then

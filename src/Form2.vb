@@ -80,9 +80,7 @@ Public Class Form2
 
         If signature <> "" Then
             Dim username As String = InputBox("Please, put a username in the field below (optional)", "Add a friend")
-            If username = "" Then
-                signature = If(signature, "")
-            Else
+            If username <> "" Then
                 ' A saved line is either the bare signature or the signature and username joined
                 ' by " | ". For example, "AB12" plus "Bob" becomes "AB12 | Bob", which is the
                 ' shape the remove handler matches.
